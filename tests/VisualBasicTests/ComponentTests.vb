@@ -15,6 +15,15 @@ Public Class ComponentTests
         End Using
     End Function
 
+    ' Runs a transfer of 10 from Karl in Bank1 to Donald in Bank2 and checks that both balances moved.
+    Public Shared Sub AssertTransfersTen(ByVal Transfer As Action)
+        Dim karl As Integer = Balance(Bank1, "Karl")
+        Dim donald As Integer = Balance(Bank2, "Donald")
+        Transfer()
+        Assert.Equal(karl - 10, Balance(Bank1, "Karl"))
+        Assert.Equal(donald + 10, Balance(Bank2, "Donald"))
+    End Sub
+
     <Fact>
     Public Sub ChargeTakesTheAmountOffTheAccount()
         Dim before As Integer = Balance(Bank1, "Karl")
@@ -31,11 +40,7 @@ Public Class ComponentTests
 
     <Fact>
     Public Sub TransferCreditsBank2AndChargesBank1()
-        Dim karl As Integer = Balance(Bank1, "Karl")
-        Dim donald As Integer = Balance(Bank2, "Donald")
-        Assert.True(New kmvb.kmvbcls().transfer(Bank1, Bank2, "Karl", "Donald", 10))
-        Assert.Equal(karl - 10, Balance(Bank1, "Karl"))
-        Assert.Equal(donald + 10, Balance(Bank2, "Donald"))
+        AssertTransfersTen(Sub() Assert.True(New kmvb.kmvbcls().transfer(Bank1, Bank2, "Karl", "Donald", 10)))
     End Sub
 
     <Fact>

@@ -26,11 +26,7 @@ Public Class WebPageTests
 
     <Fact>
     Public Sub TransferBetweenGoodAccountsMovesBothBalances()
-        Dim karl As Integer = ComponentTests.Balance(ComponentTests.Bank1, "Karl")
-        Dim donald As Integer = ComponentTests.Balance(ComponentTests.Bank2, "Donald")
-        Assert.StartsWith("Success (", Transfer("Karl", "Donald"))
-        Assert.Equal(karl - 10, ComponentTests.Balance(ComponentTests.Bank1, "Karl"))
-        Assert.Equal(donald + 10, ComponentTests.Balance(ComponentTests.Bank2, "Donald"))
+        ComponentTests.AssertTransfersTen(Sub() Assert.StartsWith("Success (", Transfer("Karl", "Donald")))
     End Sub
 
     <Fact>

@@ -17,16 +17,12 @@ Public Class WindowTests
 
     <Fact>
     Public Sub CompTestTransferButtonMovesBothBalances()
-        Dim karl As Integer = ComponentTests.Balance(ComponentTests.Bank1, "Karl")
-        Dim donald As Integer = ComponentTests.Balance(ComponentTests.Bank2, "Donald")
         Using window As New CompTest.MainForm
             window.Show()
             Using closer As Windows.Forms.Timer = CloseMessageBoxes(window)
-                CType(window.Controls("cmdkmvb"), Button).PerformClick()
+                ComponentTests.AssertTransfersTen(Sub() CType(window.Controls("cmdkmvb"), Button).PerformClick())
             End Using
         End Using
-        Assert.Equal(karl - 10, ComponentTests.Balance(ComponentTests.Bank1, "Karl"))
-        Assert.Equal(donald + 10, ComponentTests.Balance(ComponentTests.Bank2, "Donald"))
     End Sub
 
     <Fact>
