@@ -26,6 +26,19 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub CompTestMovesNoMoneyForAnAmountThatIsNotANumber()
+        Dim karl As Integer = ComponentTests.Balance(ComponentTests.Bank1, "Karl")
+        Using window As New CompTest.MainForm
+            window.Show()
+            window.Controls("txtAmount").Text = "ten"
+            Using closer As Windows.Forms.Timer = CloseMessageBoxes(window)
+                CType(window.Controls("cmdk1cs"), Button).PerformClick()
+            End Using
+        End Using
+        Assert.Equal(karl, ComponentTests.Balance(ComponentTests.Bank1, "Karl"))
+    End Sub
+
+    <Fact>
     Public Sub BankMonitorShowsBothBanksAndFollowsThem()
         Using window As New BankMonitor.MainForm
             window.Show()
