@@ -242,15 +242,12 @@ class Session(Stream stream, Dictionary<string, string> catalogs)
         if (request == 5)
             transactionId++;
         // Begin gives the new descriptor; commit and rollback give back the old one.
+        var descriptor = new byte[] { 8 }.Concat(BitConverter.GetBytes(transactionId)).ToArray();
         Token(0xE3, b =>
         {
             b.Write(change);
-            if (request != 5)
-                b.Write((byte)0);
-            b.Write((byte)8);
-            b.Write(transactionId);
-            if (request == 5)
-                b.Write((byte)0);
+            b.Write(request == 5 ? descriptor : new byte[] { 0 });
+            b.Write(request == 5 ? new byte[] { 0 } : descriptor);
         });
         Done(0, 0, 0);
     }
