@@ -25,15 +25,21 @@ namespace k1cs
 			SqlCommand cmd = new SqlCommand(SQLStr,conn);
 			// A null account is sent as an empty string.
 			cmd.Parameters.Add(new SqlParameter("@Account", (object)Account ?? string.Empty));
-			conn.Open();
-			i = cmd.ExecuteNonQuery();
-			// Both zero matches and several rows sharing one description count as failure.
-			if ( i != 1 )
+			try
 			{
-				throw new Exception("Invalid account or insufficient money.");
+				conn.Open();
+				i = cmd.ExecuteNonQuery();
+				// Both zero matches and several rows sharing one description count as failure.
+				if ( i != 1 )
+				{
+					throw new Exception("Invalid account or insufficient money.");
+				}
 			}
-			cmd.Dispose();
-			conn.Close();
+			finally
+			{
+				cmd.Dispose();
+				conn.Close();
+			}
 		}
 	}
 }

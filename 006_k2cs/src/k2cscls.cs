@@ -35,16 +35,19 @@ namespace k2cs
 		// with "Invalid account."
 		myCommand.Parameters.AddWithValue("@Account", (object)Account ?? DBNull.Value);
 
-		myConnection.Open();
-		RowsAffected = myCommand.ExecuteNonQuery();
-		// Zero rows (no match) or several rows (duplicate descriptions) both throw, so
-		// AutoComplete aborts the transaction and the update is rolled back.
-		if (RowsAffected != 1) {
-	  	  throw new Exception("Invalid account."); 
+		try {
+			myConnection.Open();
+			RowsAffected = myCommand.ExecuteNonQuery();
+			// Zero rows (no match) or several rows (duplicate descriptions) both throw, so
+			// AutoComplete aborts the transaction and the update is rolled back.
+			if (RowsAffected != 1) {
+		  	  throw new Exception("Invalid account."); 
+			}
+		} finally {
+			// These cleanup calls run on every path, an exception thrown above included.
+			myCommand.Dispose();
+			myConnection.Close();	                 
 		}
-		// These cleanup calls are skipped when an exception is thrown above.
-		myCommand.Dispose();
-		myConnection.Close();	                 
 	}
     }
 }

@@ -50,8 +50,12 @@ public class ComponentTests
     [Fact]
     public void UnknownAccountsAndChargesPastTheBalanceFail()
     {
-        Assert.Equal("Invalid account or insufficient money.", Assert.Throws<Exception>(() => new k1cs.k1cscls().charge(Bank1, "Nobody", 10)).Message);
-        Assert.Equal("Invalid account.", Assert.Throws<Exception>(() => new k2cs.k2cscls().credit(Bank2, "Nobody", 10)).Message);
+        // With a pool of one connection, a failed call that kept its connection would make the next one time out.
+        for (var call = 0; call < 2; call++)
+        {
+            Assert.Equal("Invalid account or insufficient money.", Assert.Throws<Exception>(() => new k1cs.k1cscls().charge(Bank1 + "; Max Pool Size=1; Connect Timeout=2", "Nobody", 10)).Message);
+            Assert.Equal("Invalid account.", Assert.Throws<Exception>(() => new k2cs.k2cscls().credit(Bank2 + "; Max Pool Size=1; Connect Timeout=2", "Nobody", 10)).Message);
+        }
         Assert.Equal("Invalid account.", Assert.Throws<Exception>(() => new k2cs.k2cscls().credit(Bank2, null, 10)).Message);
         var karl = Balance(Bank1, "Karl");
         Assert.Contains("CHECK constraint failed", Assert.Throws<SqlException>(() => new k1cs.k1cscls().charge(Bank1, "Karl", karl + 1)).Message);
