@@ -25,8 +25,16 @@ Public Class MainForm
                 txtConn1.Enabled = False
                 txtConn2.Enabled = False
                 txtRefresh.Enabled = False
-                ' Refresh once now rather than waiting for the first tick.
-                RefreshOutput()
+                ' Refresh once now rather than waiting for the first tick. If it fails, the fields open
+                ' again so the connection strings can be corrected.
+                Try
+                    RefreshOutput()
+                Catch
+                    txtConn1.Enabled = True
+                    txtConn2.Enabled = True
+                    txtRefresh.Enabled = True
+                    Throw
+                End Try
                 Timer1.Enabled = True
                 cmdStartStop.Text = "Stop Monitoring"
             End If
@@ -63,23 +71,29 @@ Public Class MainForm
 
         Dim trnMySelectTrn As SqlTransaction
 
-        cnBank1.Open()
-        ' ReadUncommitted lets the select read rows locked by transfers still in progress instead
-        ' of waiting, so balances may include uncommitted changes.
-        trnMySelectTrn = cnBank1.BeginTransaction(IsolationLevel.ReadUncommitted)
-        adpBank1.SelectCommand.Transaction = trnMySelectTrn
-        adpBank1.Fill(dsBanks, "Bank1_Accounts")
-        trnMySelectTrn.Commit()
-        cnBank1.Close()
-        adpBank1.Dispose()
+        Try
+            cnBank1.Open()
+            ' ReadUncommitted lets the select read rows locked by transfers still in progress instead
+            ' of waiting, so balances may include uncommitted changes.
+            trnMySelectTrn = cnBank1.BeginTransaction(IsolationLevel.ReadUncommitted)
+            adpBank1.SelectCommand.Transaction = trnMySelectTrn
+            adpBank1.Fill(dsBanks, "Bank1_Accounts")
+            trnMySelectTrn.Commit()
+            cnBank1.Close()
+            adpBank1.Dispose()
 
-        cnBank2.Open()
-        trnMySelectTrn = cnBank2.BeginTransaction(IsolationLevel.ReadUncommitted)
-        adpBank2.SelectCommand.Transaction = trnMySelectTrn
-        adpBank2.Fill(dsBanks, "Bank2_Accounts")
-        trnMySelectTrn.Commit()
-        cnBank2.Close()
-        adpBank2.Dispose()
+            cnBank2.Open()
+            trnMySelectTrn = cnBank2.BeginTransaction(IsolationLevel.ReadUncommitted)
+            adpBank2.SelectCommand.Transaction = trnMySelectTrn
+            adpBank2.Fill(dsBanks, "Bank2_Accounts")
+            trnMySelectTrn.Commit()
+            cnBank2.Close()
+            adpBank2.Dispose()
+        Finally
+            ' A failed Open, BeginTransaction or Fill leaves neither connection open.
+            cnBank1.Close()
+            cnBank2.Close()
+        End Try
 
         dgBanca1.DataSource = dsBanks.Tables("Bank1_Accounts")
         dgBanca2.DataSource = dsBanks.Tables("Bank2_Accounts")
@@ -95,10 +109,13 @@ Public Class MainForm
     Private Sub Timer1_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles Timer1.Elapsed
         ' The timer is stopped while refreshing so ticks cannot pile up when a refresh takes
         ' longer than the interval. Elapsed runs on the form's thread because SynchronizingObject
-        ' is the form.
+        ' is the form. It starts again after a refresh that fails, so monitoring goes on.
         Timer1.Enabled = False
-        RefreshOutput()
-        Timer1.Enabled = True
+        Try
+            RefreshOutput()
+        Finally
+            Timer1.Enabled = True
+        End Try
     End Sub
 
 End Class

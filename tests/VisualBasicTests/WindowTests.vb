@@ -69,6 +69,40 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub BankMonitorGoesOnAfterAFailedStartOrRefresh()
+        Using window As New BankMonitor.MainForm
+            window.Show()
+            Dim startStop As Button = CType(window.Controls("cmdStartStop"), Button)
+            Dim grid1 As DataGrid = CType(window.Controls("dgBanca1"), DataGrid)
+            Dim conn1 As Control = window.Controls("txtConn1")
+            Dim bank1 As String = conn1.Text
+            Dim noBank As String = bank1.Replace("Bank1", "Bank3") & "; ConnectRetryCount=0"
+            Dim rowsShownBecome = Sub(count As Integer)
+                                      Dim deadline As Date = Date.Now.AddSeconds(10)
+                                      Do While CType(grid1.DataSource, DataTable).Rows.Count <> count AndAlso Date.Now < deadline
+                                          Application.DoEvents()
+                                          Thread.Sleep(50)
+                                      Loop
+                                      Assert.Equal(count, CType(grid1.DataSource, DataTable).Rows.Count)
+                                  End Sub
+            window.Controls("txtRefresh").Text = "1"
+            conn1.Text = noBank
+            Assert.ThrowsAny(Of Exception)(Sub() startStop.PerformClick())
+            Assert.True(conn1.Enabled)
+
+            conn1.Text = bank1
+            startStop.PerformClick()
+            rowsShownBecome(2)
+            ' A refresh that fails clears the grid; the next one fills it again.
+            conn1.Text = noBank
+            rowsShownBecome(0)
+            conn1.Text = bank1
+            rowsShownBecome(2)
+            startStop.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BankMonitorRefusesRefreshRatesOutside1To100()
         Using window As New BankMonitor.MainForm
             window.Show()
