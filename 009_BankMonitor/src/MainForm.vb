@@ -25,15 +25,16 @@ Public Class MainForm
                 txtConn1.Enabled = False
                 txtConn2.Enabled = False
                 txtRefresh.Enabled = False
-                ' Refresh once now rather than waiting for the first tick. If it fails, the fields open
-                ' again so the connection strings can be corrected.
+                ' Refresh once now rather than waiting for the first tick. If it fails, the error is
+                ' shown and the fields open again so the connection strings can be corrected.
                 Try
                     RefreshOutput()
-                Catch
+                Catch ex As Exception
                     txtConn1.Enabled = True
                     txtConn2.Enabled = True
                     txtRefresh.Enabled = True
-                    Throw
+                    MessageBox.Show(ex.Message)
+                    Exit Sub
                 End Try
                 Timer1.Enabled = True
                 cmdStartStop.Text = "Stop Monitoring"

@@ -87,8 +87,11 @@ Public Class WindowTests
                                   End Sub
             window.Controls("txtRefresh").Text = "1"
             conn1.Text = noBank
-            Assert.ThrowsAny(Of Exception)(Sub() startStop.PerformClick())
+            Using closer As Windows.Forms.Timer = CloseMessageBoxes(window)
+                startStop.PerformClick()
+            End Using
             Assert.True(conn1.Enabled)
+            Assert.Equal("Start Monitoring", startStop.Text)
 
             conn1.Text = bank1
             startStop.PerformClick()
