@@ -15,6 +15,15 @@ Public Class WindowTests
         Return closer
     End Function
 
+    ' Lets the window's timer run until Shown is true, for at most 10 seconds.
+    Private Shared Sub WaitUntil(ByVal Shown As Func(Of Boolean))
+        Dim deadline As Date = Date.Now.AddSeconds(10)
+        Do While Not Shown() AndAlso Date.Now < deadline
+            Application.DoEvents()
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
     <Fact>
     Public Sub CompTestTransferButtonMovesBothBalances()
         Using window As New CompTest.MainForm
@@ -54,11 +63,7 @@ Public Class WindowTests
             Assert.Equal(ComponentTests.Balance(ComponentTests.Bank2, "Donald"), CInt(CType(grid2.DataSource, DataTable).Select("Description = 'Donald'")(0)("Amount")))
             Call New k1vb.k1vbcls().charge(ComponentTests.Bank1, "Karl", 10)
             Dim karl As Integer = ComponentTests.Balance(ComponentTests.Bank1, "Karl")
-            Dim deadline As Date = Date.Now.AddSeconds(10)
-            Do While CInt(karlShown()) <> karl AndAlso Date.Now < deadline
-                Application.DoEvents()
-                Thread.Sleep(50)
-            Loop
+            WaitUntil(Function() CInt(karlShown()) = karl)
             Assert.Equal(karl, CInt(karlShown()))
 
             startStop.PerformClick()
@@ -78,11 +83,7 @@ Public Class WindowTests
             Dim bank1 As String = conn1.Text
             Dim noBank As String = bank1.Replace("Bank1", "Bank3") & "; ConnectRetryCount=0"
             Dim rowsShownBecome = Sub(count As Integer)
-                                      Dim deadline As Date = Date.Now.AddSeconds(10)
-                                      Do While CType(grid1.DataSource, DataTable).Rows.Count <> count AndAlso Date.Now < deadline
-                                          Application.DoEvents()
-                                          Thread.Sleep(50)
-                                      Loop
+                                      WaitUntil(Function() CType(grid1.DataSource, DataTable).Rows.Count = count)
                                       Assert.Equal(count, CType(grid1.DataSource, DataTable).Rows.Count)
                                   End Sub
             window.Controls("txtRefresh").Text = "1"
