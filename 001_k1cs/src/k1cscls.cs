@@ -24,7 +24,7 @@ namespace k1cs
 			SqlConnection conn = new SqlConnection(ConnString);
 			SqlCommand cmd = new SqlCommand(SQLStr,conn);
 			// A null account is sent as an empty string.
-			cmd.Parameters.Add(new SqlParameter("@Account", (object)Account ?? string.Empty));
+			cmd.Parameters.Add(new SqlParameter("@Account", Account ?? string.Empty));
 			try
 			{
 				conn.Open();
